@@ -1237,6 +1237,49 @@ Public Class MainWindow
         CustomSizeToolStripMenuItem.Checked = False
     End Sub
 
+    ''' <summary>
+    ''' The screen-size entries. WsFactor multiplies the preview width, so the widescreen TV entry
+    ''' (4/3) shows a 16:9 picture on a 1024x768 signal.
+    ''' </summary>
+    Private Sub X768ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        SetScreenSize(1024, 768, 1, X768ToolStripMenuItem)
+    End Sub
+
+    Private Sub X768WideToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        SetScreenSize(1024, 768, 4 / 3, X768WideToolStripMenuItem)
+    End Sub
+
+    Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        SetScreenSize(1280, 720, 1, ToolStripMenuItem2)
+    End Sub
+
+    Private Sub X800ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        SetScreenSize(1280, 800, 1, X800ToolStripMenuItem)
+    End Sub
+
+    Private Sub X900ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        SetScreenSize(1440, 900, 1, X900ToolStripMenuItem)
+    End Sub
+
+    Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        SetScreenSize(1920, 1080, 1, ToolStripMenuItem3)
+    End Sub
+
+    Private Sub CustomSizeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' A cancelled box returns "", which Val reads as 0, so nothing changes.
+        Dim NewWidth As Integer = Val(InputBox("Screen width in pixels", "Custom size", ScreenSize.Width))
+        If NewWidth <= 0 Then Exit Sub
+        Dim NewHeight As Integer = Val(InputBox("Screen height in pixels", "Custom size", ScreenSize.Height))
+        If NewHeight > 0 Then SetScreenSize(NewWidth, NewHeight, 1, CustomSizeToolStripMenuItem)
+    End Sub
+
+    Private Sub SetScreenSize(ByVal Width As Integer, ByVal Height As Integer, ByVal Factor As Double, ByVal MenuItem As ToolStripMenuItem)
+        ScreenSize = New Size(Width, Height)
+        WsFactor = Factor
+        ChangeScreenSize(True)
+        MenuItem.Checked = True                                     'ChangeScreenSize has cleared every tick
+    End Sub
+
     Private Sub HelpToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripMenuItem.Click
         ' The relative name is resolved against the current working directory.
         If IO.File.Exists("Magic Lantern Help.chm") Then System.Diagnostics.Process.Start("Magic Lantern Help.chm") Else MsgBox("I cannot find a help file")

@@ -30,7 +30,7 @@ Public Class FrameType
         Timer1.Enabled = True
     End Sub
 
-    Private Sub PictureBox1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub PictureBox1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseClick
         Select Case e.Button
             Case MouseButtons.Left
                 BackOneSlide = True

@@ -134,6 +134,24 @@ Public Class MainWindow
         End With
     End Function
 
+    ''' <summary>
+    ''' Centre the picture at its zoom factor in the preview's coordinates, which are
+    ''' ScreenSize.Width / WsFactor wide and ScreenSize.Height high, as ZFactorMin measures them.
+    ''' </summary>
+    Private Sub FindCentreStart(ByVal thisSlide As Slide)
+        With thisSlide
+            .OriginStart.X = CInt((ScreenSize.Width / WsFactor - .bmBitMap.Width * .ZfactorStart) / 2)
+            .OriginStart.Y = CInt((ScreenSize.Height - .bmBitMap.Height * .ZfactorStart) / 2)
+        End With
+    End Sub
+
+    Private Sub FindCentreFinish(ByVal thisSlide As Slide)
+        With thisSlide
+            .OriginFinish.X = CInt((ScreenSize.Width / WsFactor - .bmBitMap.Width * .ZfactorFinish) / 2)
+            .OriginFinish.Y = CInt((ScreenSize.Height - .bmBitMap.Height * .ZfactorFinish) / 2)
+        End With
+    End Sub
+
     Private Sub pNLPhotoStart_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picPhotoStart.MouseDown
         ' Save current location
         StartPos = e.Location
@@ -958,6 +976,43 @@ Public Class MainWindow
         End If
 
 
+    End Sub
+
+    ' ================================================================
+    ' Screen size menu. The wide entries narrow the preview to 16:9, since the width is divided
+    ' by WsFactor.
+    ' ================================================================
+    Private Sub X900ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        SetScreenSize(1440, 900, 1.0, X900ToolStripMenuItem)
+    End Sub
+
+    Private Sub X900WideToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        SetScreenSize(1440, 900, 0.9, X900WideToolStripMenuItem)
+    End Sub
+
+    Private Sub X800ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        SetScreenSize(1280, 800, 1.0, X800ToolStripMenuItem)
+    End Sub
+
+    Private Sub X800WideToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        SetScreenSize(1280, 800, 0.9, X800WideToolStripMenuItem)
+    End Sub
+
+    Private Sub X768ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        SetScreenSize(1024, 768, 1.0, X768ToolStripMenuItem)
+    End Sub
+
+    Private Sub X768WideToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        SetScreenSize(1024, 768, 0.75, X768WideToolStripMenuItem)
+    End Sub
+
+    Private Sub SetScreenSize(ByVal Width As Integer, ByVal Height As Integer, ByVal Factor As Double, ByVal MenuItem As ToolStripMenuItem)
+        ScreenSize = New Size(Width, Height)
+        WsFactor = Factor
+        ChangeScreenSize()
+        For Each Item As ToolStripMenuItem In ScreenSizeToolStripMenuItem.DropDownItems
+            Item.Checked = Item Is MenuItem
+        Next
     End Sub
 
     Private Sub pnlSlides_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlSlides.Paint
