@@ -8,6 +8,8 @@ Imports System.Reflection
 Public Module UI
     Private ReadOnly Work As New System.Collections.Concurrent.BlockingCollection(Of Action)
     Private UIThread As Threading.Thread
+    Private ReadOnly Steps As New Queue(Of KeyValuePair(Of String, Action(Of Form)))
+    Private Ticker As Timer
     ''' <summary>The message (or title) of each modal box that Answer clicked, oldest first.</summary>
     Public ReadOnly Seen As New List(Of String)
 
@@ -27,6 +29,7 @@ Public Module UI
         Work.Add(Sub()
                      Try
                          Seen.Clear()
+                         Steps.Clear()
                          Body()
                      Catch ex As Exception
                          Failure = ex
@@ -38,20 +41,22 @@ Public Module UI
     End Sub
 
     ''' <summary>
-    ''' Clicks, in each modal box that opens from now on, the button whose text comes next.
+    ''' Queues an answer for the next modal box that opens: Fill (if given) acts on the box, then
+    ''' the button with the given text is clicked. Boxes are answered in the order queued.
     ''' </summary>
-    Public Sub Answer(ByVal ParamArray Buttons() As String)
-        Dim Pending As New Queue(Of String)(Buttons)
-        Dim Ticker As New Timer With {.Interval = 50}
+    Public Sub Answer(ByVal Button As String, Optional ByVal Fill As Action(Of Form) = Nothing)
+        Steps.Enqueue(New KeyValuePair(Of String, Action(Of Form))(Button, Fill))
+        If Ticker IsNot Nothing Then Return
+        Ticker = New Timer With {.Interval = 50}
         AddHandler Ticker.Tick, Sub()
-                                    If Pending.Count = 0 Then Ticker.Dispose() : Return
+                                    If Steps.Count = 0 Then Return
                                     For Each Box As Form In Application.OpenForms
-                                        If Not Box.Modal Then Continue For
-                                        Dim Wanted = FindButton(Box, Pending.Peek)
+                                        Dim Wanted = If(Box.Modal AndAlso Box.Visible, FindControl(Of Button)(Box, Steps.Peek.Key), Nothing)
                                         If Wanted Is Nothing Then Continue For
                                         Dim Message = Box.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                                         Seen.Add(If(Message Is Nothing, Box.Text, Message.GetValue(Box)))
-                                        Pending.Dequeue()
+                                        Dim Filler = Steps.Dequeue.Value
+                                        If Filler IsNot Nothing Then Filler(Box)
                                         Wanted.PerformClick()
                                         Exit For
                                     Next
@@ -59,10 +64,22 @@ Public Module UI
         Ticker.Start()
     End Sub
 
-    Private Function FindButton(ByVal Parent As Control, ByVal Text As String) As Button
+    ''' <summary>Types a path into the file name box of a file dialog.</summary>
+    Public Sub TypeFileName(ByVal Box As Form, ByVal Path As String)
+        FindControl(Of ComboBox)(Box, Nothing).Text = Path
+    End Sub
+
+    ''' <summary>The first control of the type with the text given (for Nothing, an editable one).</summary>
+    Public Function FindControl(Of T As Control)(ByVal Parent As Control, ByVal Text As String) As T
         For Each Child As Control In Parent.Controls
-            If TypeOf Child Is Button AndAlso Child.Text.Replace("&", "") = Text Then Return Child
-            Dim Inner = FindButton(Child, Text)
+            If TypeOf Child Is T Then
+                If Text Is Nothing Then
+                    If TypeOf Child IsNot ComboBox OrElse CType(Child, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then Return Child
+                ElseIf Child.Text.Replace("&", "") = Text Then
+                    Return Child
+                End If
+            End If
+            Dim Inner = FindControl(Of T)(Child, Text)
             If Inner IsNot Nothing Then Return Inner
         Next
         Return Nothing
@@ -76,27 +93,34 @@ Public Module UI
         Throw New MissingMethodException(Target.GetType.Name, Name)
     End Function
 
+    ''' <summary>Clicks a menu item or button through its handler, as a user's click does.</summary>
+    Public Sub Click(ByVal Target As Object, ByVal Handler As String)
+        CallPrivate(Target, Handler, Target, EventArgs.Empty)
+    End Sub
+
     ''' <summary>Reads a field of the program that is not public.</summary>
     Public Function GetPrivate(ByVal Target As Object, ByVal Name As String) As Object
         Return Target.GetType.GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Target)
     End Function
 
-    ''' <summary>Lets the forms paint and their timers tick for the given time.</summary>
-    Public Sub Pump(ByVal Milliseconds As Integer)
-        Dim Until = Date.Now.AddMilliseconds(Milliseconds)
-        While Date.Now < Until
+    ''' <summary>Lets the forms paint and their timers tick until the condition holds (or the time is up).</summary>
+    Public Function PumpUntil(ByVal Condition As Func(Of Boolean), Optional ByVal Milliseconds As Integer = 10000) As Boolean
+        Dim Limit = Date.Now.AddMilliseconds(Milliseconds)
+        While Date.Now < Limit
+            If Condition() Then Return True
             Application.DoEvents()
             Threading.Thread.Sleep(10)
         End While
-    End Sub
+        Return Condition()
+    End Function
 
-    ''' <summary>Writes a JPEG of the given size (a plain colour) and returns its path.</summary>
+    ''' <summary>Writes a JPEG of the given size and returns its path.</summary>
     Public Function MakePicture(ByVal Folder As String, ByVal Name As String, ByVal Width As Integer, ByVal Height As Integer) As String
-        Directory.CreateDirectory(Folder)
         Dim Path = IO.Path.Combine(Folder, Name)
         Using Picture As New Bitmap(Width, Height)
             Using G = Graphics.FromImage(Picture)
                 G.Clear(Color.SteelBlue)
+                G.FillRectangle(Brushes.Orange, 0, 0, Width \ 2, Height \ 3)
             End Using
             Picture.Save(Path, Imaging.ImageFormat.Jpeg)
         End Using
@@ -108,5 +132,20 @@ Public Module UI
         Dim Path = IO.Path.Combine(IO.Path.GetTempPath, "slides-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(Path)
         Return Path
+    End Function
+End Module
+
+''' <summary>
+''' Drives the real X pointer with xdotool while the test's UI thread goes on pumping, for the
+''' jobs that read the mouse itself (GetAsyncKeyState through the user32 stand-in).
+''' </summary>
+Public Module Pointer
+    ''' <summary>Starts xdotool with the given commands, where X and Y are a control's screen point.</summary>
+    Public Function Drive(ByVal Commands As String) As Process
+        Return Process.Start(New ProcessStartInfo("xdotool", Commands) With {.UseShellExecute = False})
+    End Function
+
+    Public Function Centre(ByVal Target As Control) As Point
+        Return Target.PointToScreen(New Point(Target.Width \ 2, Target.Height \ 2))
     End Function
 End Module

@@ -745,8 +745,8 @@ Public Class MainWindow
                 FrameA.Finish()
                 FrameB.Finish()
                 ' And evaluates both sides, so CurrentSlide moves on even when testing. Only the
-                ' restart of the show depends on testing.
-                If Not testing And FindNextSlide() Then FrameA.Start(2)
+                ' restart of the show depends on testing, and on a show being on screen (F9).
+                If FrameA.Visible Then If Not testing And FindNextSlide() Then FrameA.Start(2)
                 ' This deletes the photo from disk, not just the slide, and happens before the
                 ' slide is removed from the panel.
                 My.Computer.FileSystem.DeleteFile(Filename)
@@ -757,11 +757,11 @@ Public Class MainWindow
                     ' RenameFile takes a bare new name, so only name plus the original extension
                     ' is passed. The existence check covers the same directory.
                     NewFilename = RenameDialog.TextBox1.Text & IO.Path.GetExtension(Filename)
-                    If IO.File.Exists(IO.Path.GetDirectoryName(Filename) & "\" & NewFilename) Then
+                    If IO.File.Exists(IO.Path.Combine(IO.Path.GetDirectoryName(Filename), NewFilename)) Then
                         MsgBox("A file with this name already exists. Choose another name")
                     Else
                         My.Computer.FileSystem.RenameFile(Filename, NewFilename)
-                        slide.Filename = IO.Path.GetDirectoryName(Filename) & "\" & NewFilename
+                        slide.Filename = IO.Path.Combine(IO.Path.GetDirectoryName(Filename), NewFilename)
                         ' Updating the local Filename means a rename and a rotate chosen together
                         ' rotate the renamed file.
                         Filename = slide.Filename
@@ -782,7 +782,7 @@ Public Class MainWindow
                     SetSelectedSlide(slide)
                     FrameA.Finish()
                     FrameB.Finish()
-                    FrameA.Start(2)            'In case Tested photos are seen before Form has time to dispose of image, forces reload
+                    If FrameA.Visible Then FrameA.Start(2) 'In a show (F9), forces the reload of the turned photo
                 End If
             End If
 
@@ -1134,6 +1134,7 @@ Public Class MainWindow
                 End Select
             Next
             RepositionSlides()
+            UpdateTotalTime()
             Me.Cursor = Cursors.Arrow
         End If
         FileDialogBox.Dispose()

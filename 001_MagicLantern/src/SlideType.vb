@@ -66,11 +66,6 @@ Public Class SlideType
                             Caption = ""
                         Else
                             If File.Exists(FName) Then
-                                If Type = "MOVIE" Then
-                                    mediaOpen(FName, Nothing)
-                                    Interval2 = mediaGetLength()
-                                    mediaClose()
-                                End If
                                 EnableFlag = True
                                 Caption = ShortFileName
                             Else
@@ -116,6 +111,13 @@ Public Class SlideType
                 ImageWidth = TempImage.Width
                 ImageHeight = TempImage.Height
                 SetDefaultFactors()
+                ' A movie's duration is its own length, read after SetDefaultFactors has set the
+                ' default one.
+                If Type = "MOVIE" And FName <> "New" Then
+                    mediaOpen(FName, Nothing)
+                    Interval2 = mediaGetLength()
+                    mediaClose()
+                End If
                 CreateThumbnail(TempImage)
                 DrawSlide()
             End Using
