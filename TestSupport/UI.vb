@@ -142,6 +142,7 @@ End Module
 Public Module Pointer
     ''' <summary>Starts xdotool with the given commands, where X and Y are a control's screen point.</summary>
     Public Function Drive(ByVal Commands As String) As Process
+        PumpUntil(Function() False, 300)            ' lets the window show and settle first
         Return Process.Start(New ProcessStartInfo("xdotool", Commands) With {.UseShellExecute = False})
     End Function
 

@@ -18,7 +18,7 @@
 #define ERR_DUPLICATE_ALIAS 289
 #define ERR_INVALID_FILE 296
 
-enum mode { STOPPED, PLAYING, PAUSED };
+enum mode { OPENED, STOPPED, PLAYING, PAUSED };
 
 struct device {
     char alias[64];
@@ -250,7 +250,7 @@ int mciSendStringA(const char *command, char *out, unsigned int size, void *call
         if (!strcasecmp(word, "volume"))
             return reply(out, size, "%ld", d->volume);
         if (!strcasecmp(word, "mode")) {
-            static const char *names[] = { "stop", "play", "pause" };
+            static const char *names[] = { "open", "stop", "play", "pause" };
             current_position(d);
             if (out && size)
                 snprintf(out, size, "%s", names[d->mode]);

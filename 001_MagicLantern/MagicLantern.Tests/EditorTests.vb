@@ -10,7 +10,7 @@ Public Class EditorTests
                 Dim Slide = AddPicture(Window, MakePicture(NewFolder(), "a.jpg", 640, 480))
                 Slide.Interval1 = 1500 : Slide.PauseFlag = True
                 Dim At = Centre(Slide.picSlide)
-                Drive($"mousemove {At.X} {At.Y} click 1")
+                Drive($"mousemove {At.X} {At.Y} mousedown 1 sleep 0.2 mouseup 1")
                 Assert.True(PumpUntil(Function() SelectedSlide Is Slide))
                 Assert.True(Slide.SelectFlag)
                 Assert.Equal(1.5D, Window.NumericUpDown2.Value)
@@ -191,6 +191,25 @@ Public Class EditorTests
                 Answer("Cancel")
                 Click(Window, "menuitemExit_Click")
                 Assert.Equal(2, Seen.Count)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DroppedFilesFoldersAndShowsGoAfterTheSelectionAndAreSorted()
+        Run(Sub()
+                Dim Folder = NewFolder()
+                Dim Inner = Directory.CreateDirectory(IO.Path.Combine(Folder, "Holiday")).FullName
+                MakePicture(Inner, "y.jpg", 300, 200)
+                MakePicture(Inner, "x.jpg", 300, 200)
+                Dim Show = IO.Path.Combine(Folder, "show.txt")
+                File.WriteAllLines(Show, {"MAGIC LANTERN file", "NEW SLIDE:          IMAGE", "FILENAME:           " & MakePicture(Folder, "s.jpg", 300, 200), "---"})
+                Dim Window = NewMainWindow()
+                Window.SetSelectedSlide(AddPicture(Window, MakePicture(Folder, "first.jpg", 300, 200)))
+                For Each Dropped In {MakePicture(Folder, "k.jpg", 300, 200), Inner, Show}
+                    Dim Drop As New DataObject(DataFormats.FileDrop, New String() {Dropped})
+                    CallPrivate(Window, "pnlSlides_DragDrop", Window.pnlSlides, New DragEventArgs(Drop, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+                Next
+                Assert.Equal("first,k,[Holiday],x,y,s", Names(Window))
             End Sub)
     End Sub
 

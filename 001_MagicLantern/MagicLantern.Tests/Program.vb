@@ -6,6 +6,9 @@ Imports Magic_Lantern
 ''' </summary>
 Public Module Program
     Public Function NewMainWindow() As MainWindow
+        Dim Old = Global.Magic_Lantern.My.MyProject.Forms.MainWindow
+        Frame(Old, "A").Dispose()
+        Frame(Old, "B").Dispose()
         Global.Magic_Lantern.My.MyProject.Forms.MainWindow = Nothing
         Global.Magic_Lantern.My.MySettings.Default.Reset()
         Modified = False
@@ -24,6 +27,19 @@ Public Module Program
     Public Function AddPicture(ByVal Window As MainWindow, ByVal Path As String) As SlideType
         Dim Slide = Window.AddSlide("IMAGE", False)
         Slide.Filename = Path
+        Return Slide
+    End Function
+
+    ''' <summary>The show's frame A or B.</summary>
+    Public Function Frame(ByVal Window As MainWindow, ByVal Name As String) As FrameType
+        Return Window.GetType.GetProperty("Frame" & Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Window)
+    End Function
+
+    ''' <summary>A picture slide with short intervals, so that a show runs in a moment.</summary>
+    Public Function QuickSlide(ByVal Window As MainWindow, ByVal Path As String) As SlideType
+        Global.Magic_Lantern.My.MySettings.Default.FadeTime = 0.1
+        Dim Slide = AddPicture(Window, Path)
+        Slide.Interval1 = 100 : Slide.Interval2 = 200 : Slide.Interval3 = 100
         Return Slide
     End Function
 
