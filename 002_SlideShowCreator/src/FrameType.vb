@@ -38,12 +38,14 @@ Public Class FrameType
                 Timer2.Enabled = False
                 Timer3.Enabled = True
                 starttime = My.Computer.Clock.TickCount
+                elapsedtime = 0
             Case MouseButtons.Right
                 BackOneSlide = False
                 Timer1.Enabled = False
                 Timer2.Enabled = False
                 Timer3.Enabled = True
                 starttime = My.Computer.Clock.TickCount
+                elapsedtime = 0
         End Select
     End Sub
 

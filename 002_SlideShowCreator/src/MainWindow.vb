@@ -68,6 +68,9 @@ Public Class MainWindow
     Public Sub TerminateSlideShow()
         ' Reselects the slide that was current when the show stopped, reloading both editor views.
         SetCurrentSlide(CurrentSlide)
+        ' Hidden frames would go on through the show and move CurrentSlide on.
+        FrameA.Timer1.Enabled = False : FrameA.Timer2.Enabled = False : FrameA.Timer3.Enabled = False
+        FrameB.Timer1.Enabled = False : FrameB.Timer2.Enabled = False : FrameB.Timer3.Enabled = False
         FrameA.Hide()
         FrameB.Hide()
         Background.Hide()
