@@ -74,10 +74,12 @@ Public Class ShowTests
                 A.Bounds = Screen.PrimaryScreen.Bounds            ' as a window manager maximizes them
                 B.Bounds = Screen.PrimaryScreen.Bounds
                 Assert.True(PumpUntil(Function() A.Timer2.Enabled))
+                A.BringToFront()                                    ' the click lands on the slide being shown
                 Dim At = Centre(A.PictureBox1)
                 Drive($"mousemove {At.X} {At.Y} mousedown 3 sleep 0.2 mouseup 3")
                 Assert.True(PumpUntil(Function() CurrentSlide Is Added(2)), "forward")
-                PumpUntil(Function() False, 500)
+                Assert.True(PumpUntil(Function() B.Timer2.Enabled))
+                B.BringToFront()
                 Drive($"mousemove {At.X} {At.Y} mousedown 1 sleep 0.2 mouseup 1")
                 Assert.True(PumpUntil(Function() CurrentSlide Is Added(1)), "back")
                 Window.TerminateSlideShow()
