@@ -64,6 +64,14 @@ Public Module UI
         Ticker.Start()
     End Sub
 
+    ''' <summary>Answers the next folder dialog with the folder given (one under the home folder, where its tree reaches).</summary>
+    Public Sub AnswerFolder(ByVal Folder As String)
+        Answer("OK", Sub(Box)
+                         Dim Tree = FindControl(Of TreeView)(Box, Nothing)
+                         Tree.GetType.GetProperty("SelectedPath").SetValue(Tree, Folder)
+                     End Sub)
+    End Sub
+
     ''' <summary>Types a path into the file name box of a file dialog.</summary>
     Public Sub TypeFileName(ByVal Box As Form, ByVal Path As String)
         FindControl(Of ComboBox)(Box, Nothing).Text = Path
@@ -127,9 +135,9 @@ Public Module UI
         Return Path
     End Function
 
-    ''' <summary>A new empty folder under the temporary folder.</summary>
-    Public Function NewFolder() As String
-        Dim Path = IO.Path.Combine(IO.Path.GetTempPath, "slides-" & Guid.NewGuid.ToString("N"))
+    ''' <summary>A new empty folder under the temporary folder (or the home folder).</summary>
+    Public Function NewFolder(Optional ByVal InHome As Boolean = False) As String
+        Dim Path = IO.Path.Combine(If(InHome, Environment.GetFolderPath(Environment.SpecialFolder.Personal), IO.Path.GetTempPath), "slides-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(Path)
         Return Path
     End Function

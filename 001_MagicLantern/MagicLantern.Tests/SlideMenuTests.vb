@@ -22,15 +22,14 @@ Public Class SlideMenuTests
     <Fact>
     Public Sub AddFolderPutsACaptionSlideBeforeItsPicturesSortedByName()
         Run(Sub()
-                Dim Folder = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "slides-" & Guid.NewGuid.ToString("N"))
-                Directory.CreateDirectory(Folder)
+                Dim Folder = NewFolder(InHome:=True)
                 For Each Name In {"c.jpg", "a.jpg", "b.JPG"}
                     MakePicture(Folder, Name, 300, 200)
                 Next
                 File.WriteAllText(IO.Path.Combine(Folder, "notes.txt"), "not a slide")
                 MakeMovie(Folder, "b2.avi", 25, 40000, 32, 24)
                 Dim Window = NewMainWindow()
-                Answer("OK", Sub(Box) FindControl(Of TreeView)(Box, Nothing).GetType.GetProperty("SelectedPath").SetValue(FindControl(Of TreeView)(Box, Nothing), Folder))
+                AnswerFolder(Folder)
                 Click(Window, "menuitemAddFolder_Click")
                 Assert.Equal("[" & IO.Path.GetFileName(Folder) & "],a,b,b2,c", Names(Window))
                 Assert.Equal("MOVIE", Slides(Window)(3).Type)
