@@ -106,11 +106,6 @@ Public Module UI
         CallPrivate(Target, Handler, Target, EventArgs.Empty)
     End Sub
 
-    ''' <summary>Reads a field of the program that is not public.</summary>
-    Public Function GetPrivate(ByVal Target As Object, ByVal Name As String) As Object
-        Return Target.GetType.GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Target)
-    End Function
-
     ''' <summary>Lets the forms paint and their timers tick until the condition holds (or the time is up).</summary>
     Public Function PumpUntil(ByVal Condition As Func(Of Boolean), Optional ByVal Milliseconds As Integer = 10000) As Boolean
         Dim Limit = Date.Now.AddMilliseconds(Milliseconds)
