@@ -204,12 +204,18 @@ Public Class EditorTests
                 Dim Show = IO.Path.Combine(Folder, "show.txt")
                 File.WriteAllLines(Show, {"MAGIC LANTERN file", "NEW SLIDE:          IMAGE", "FILENAME:           " & MakePicture(Folder, "s.jpg", 300, 200), "---"})
                 Dim Window = NewMainWindow()
-                Window.SetSelectedSlide(AddPicture(Window, MakePicture(Folder, "first.jpg", 300, 200)))
-                For Each Dropped In {MakePicture(Folder, "k.jpg", 300, 200), Inner, Show}
-                    Dim Drop As New DataObject(DataFormats.FileDrop, New String() {Dropped})
-                    CallPrivate(Window, "pnlSlides_DragDrop", Window.pnlSlides, New DragEventArgs(Drop, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+                For Each Name In {"k", "e", "d"}
+                    AddPicture(Window, MakePicture(Folder, Name & ".jpg", 300, 200))
                 Next
-                Assert.Equal("first,k,[Holiday],x,y,s", Names(Window))
+                Dim DropOn = Sub(Dropped As String())
+                                 Dim Drop As New DataObject(DataFormats.FileDrop, Dropped)
+                                 CallPrivate(Window, "pnlSlides_DragDrop", Window.pnlSlides, New DragEventArgs(Drop, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+                             End Sub
+                DropOn({Inner})
+                Assert.Equal("k,e,d,[Holiday],x,y", Names(Window))
+                Window.SetSelectedSlide(Slides(Window)(0))
+                DropOn({MakePicture(Folder, "n.jpg", 300, 200), MakePicture(Folder, "m.jpg", 300, 200), Show})
+                Assert.Equal("k,m,n,e,d,[Holiday],x,y,s", Names(Window))
             End Sub)
     End Sub
 

@@ -12,8 +12,9 @@ Public Class MouseTests
                 Dim Window = NewMainWindow()
                 Dim Slide = AddPicture(Window, MakePicture(NewFolder(), "a.jpg", 300, 200))
                 Dim At = Centre(Slide.picSlide)
-                Drive($"mousemove {At.X} {At.Y} keydown shift mousedown 1 sleep 0.2 mouseup 1 keyup shift")
+                Dim Typing = Drive($"mousemove {At.X} {At.Y} keydown shift mousedown 1 sleep 0.2 mouseup 1 keyup shift")
                 Assert.True(PumpUntil(Function() Not Slide.EnableFlag))
+                PumpUntil(Function() Typing.HasExited And Control.ModifierKeys = Keys.None)     ' Shift is up again for the next test
                 Assert.Equal(Color.LightGray, Slide.Panel1.BackColor)
             End Sub)
     End Sub
@@ -34,7 +35,7 @@ Public Class MouseTests
     End Sub
 
     <Fact>
-    Public Sub ARightButtonDragDroppedOnTheCrossDeletesTheSlide()
+    Public Sub ARightButtonDragDroppedOnTheCrossDeletesTheSlideAndTheNextLeftClickSelects()
         Run(Sub()
                 Dim Folder = NewFolder()
                 Dim Window = NewMainWindow()
@@ -42,12 +43,13 @@ Public Class MouseTests
                     AddPicture(Window, MakePicture(Folder, Name & ".jpg", 300, 200))
                 Next
                 Dim From = Centre(Slides(Window)(0).picSlide)
-                ' The program measures the cross from the window's outer corner, 30 pixels of
-                ' title bar above the client area; here the window has no title bar.
-                Dim Cross = Window.Location + New Size(930, 362)
+                Dim Cross = Centre(Window.PictureBox1)
                 Drive($"mousemove {From.X} {From.Y} mousedown 3 sleep 0.3 mousemove {Cross.X} {Cross.Y} sleep 0.5 mouseup 3")
                 Assert.True(PumpUntil(Function() Names(Window) = "b"), Names(Window))
                 Assert.Equal(1, Slides(Window)(0).Index)
+                Dim Kept = Centre(Slides(Window)(0).picSlide)
+                Drive($"mousemove {Kept.X} {Kept.Y} mousedown 1 sleep 0.2 mouseup 1")
+                Assert.True(PumpUntil(Function() SelectedSlide Is Slides(Window)(0)))
             End Sub)
     End Sub
 

@@ -13,10 +13,11 @@ Public Class ShowFileTests
                 First.OriginStart = New Point(-35, 20) : First.OriginFinish = New Point(12, -8)
                 First.Interval1 = 1500 : First.Interval2 = 6000 : First.Interval3 = 500
                 First.PanFlag = True : First.PauseFlag = True : First.PointSize = 30
-                First.Caption = "Two" & vbCrLf & "lines"
+                First.Caption = "Two" & vbLf & "lines"                 ' as the caption box gives a line break
                 Dim Second = AddPicture(Window, MakePicture(Folder, "b.jpg", 600, 800))
                 Second.EnableFlag = False
                 Click(Window, "AddTerminalSlide_Click")
+                Slides(Window)(2).EnableFlag = False
                 Dim Path = IO.Path.Combine(Folder, "show.mgl")
                 Answer("Save", Sub(Box) TypeFileName(Box, Path))
                 Click(Window, "menuitemSaveSlideShow_Click")
@@ -33,7 +34,8 @@ Public Class ShowFileTests
                     Assert.True(.PanFlag And .PauseFlag And .EnableFlag)
                     Assert.Equal("Two" & vbCrLf & "lines", .Caption)
                 End With
-                Assert.False(Loaded(1).EnableFlag)
+                Assert.False(Loaded(1).EnableFlag Or Loaded(2).EnableFlag)
+                Assert.Equal({Color.LightGray, Color.LightGray}, {Loaded(1).Panel1.BackColor, Loaded(2).Panel1.BackColor})
                 Assert.Equal({"BLANK", "The End", "36"}, {Loaded(2).Type, Loaded(2).Caption, CStr(Loaded(2).PointSize)})
                 Assert.Equal(Screen.PrimaryScreen.Bounds.Size, ScreenSize)
             End Sub)

@@ -76,6 +76,32 @@ Public Class ShowTests
     End Sub
 
     <Fact>
+    Public Sub KeysAndClicksReachTheFrameShowingTheSlideAndEveryShowFillsTheScreen()
+        Run(Sub()
+                Dim Folder = NewFolder()
+                Dim Window = NewMainWindow()
+                Dim Added = {"a", "b", "c"}.Select(Function(Name) QuickSlide(Window, MakePicture(Folder, Name & ".jpg", 640, 480))).ToList
+                Added.ForEach(Sub(Slide) Slide.Interval2 = 60000)
+                Dim A = Frame(Window, "A"), B = Frame(Window, "B")
+                Click(Window, "PlayButton1_Click")
+                Assert.True(PumpUntil(Function() A.Opacity > 0.9))
+                Drive("key Right")
+                Assert.True(PumpUntil(Function() CurrentSlide Is Added(1) And B.Opacity > 0.9), "Right on the first slide")
+                Drive("key Right")
+                Assert.True(PumpUntil(Function() CurrentSlide Is Added(2) And A.Opacity > 0.9), "Right on the second slide")
+                Dim At = Centre(A)
+                Drive($"mousemove {At.X} {At.Y} click 1")
+                Assert.True(PumpUntil(Function() CurrentSlide Is Added(1)), "a left click on the third slide")
+                Drive("key Escape")
+                Assert.True(PumpUntil(Function() Not B.Visible))
+                Click(Window, "PlayButton1_Click")
+                Dim Whole = Screen.PrimaryScreen.Bounds
+                Assert.True(PumpUntil(Function() A.Bounds = Whole And B.Bounds = Whole And Global.Magic_Lantern.My.MyProject.Forms.Background.Bounds = Whole), A.Bounds.ToString)
+                Window.KeyPressed(Keys.Escape)
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AMovieSlideIsOpenedInTheFrameSizedPlayedPausedAndClosed()
         Run(Sub()
                 Dim Folder = NewFolder()

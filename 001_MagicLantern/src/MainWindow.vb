@@ -66,12 +66,12 @@ Public Class MainWindow
     End Sub
 
     Private Sub StartA()
-        FrameA.Focus()
+        FrameA.Activate()
         FrameA.Start(1)
     End Sub
 
     Private Sub StartB()
-        FrameB.Focus()
+        FrameB.Activate()
         FrameB.Start(1)
     End Sub
 
@@ -229,7 +229,7 @@ Public Class MainWindow
                     ' button released. Painting only happens through the DoEvents call below.
                     While GetAsyncKeyState(Keys.RButton) <> 0
                         DragCursor = MousePosition                                      'RelativeX= cursor position relative to start of panel
-                        ' Location is the main window's screen position, so every region below is
+                        ' Location is the main window's screen position, so the panel band below is
                         ' measured from the window's outer top-left corner, not from the client
                         ' area.
                         RelativeX = DragCursor.X - Location.X                           'RelativeScroll = relative position allowing for panel
@@ -237,9 +237,7 @@ Public Class MainWindow
                         ' 400 to 530 is the vertical band of the slide panel in window
                         ' coordinates. It must move with any change to pnlSlides' layout.
                         UpDrag = (DisplaceY > 400) And (DisplaceY < 530)        'UpDrag flag indicates that cursor is above the active drag region
-                        ' The X range matches PictureBox1's designer bounds (920 to 940). The Y
-                        ' range is 30 pixels lower than its client bounds of 320 to 344.
-                        CursorOver = (RelativeX >= 920) And (RelativeX <= 940) And (DisplaceY >= 350) And (DisplaceY <= 374) 'CursorOver indicates that cursor is over the delete slide indicator
+                        CursorOver = PictureBox1.RectangleToScreen(PictureBox1.ClientRectangle).Contains(DragCursor) 'CursorOver indicates that cursor is over the delete slide indicator
                         Select Case True
                             Case UpDrag                                                'user has dragged the slide onto the slide panel
                                 BorrowedForm.Show()                                    'restore borrowed form to show slide
@@ -289,6 +287,7 @@ Public Class MainWindow
                             pnlSlides.AutoScrollPosition = New Point(slideStart, 0)          'Restore panel to original position
                             Modify(True)
                         Case CursorOver
+                            Application.DoEvents()            'lets the slide take its button release before it is removed
                             RemoveSlide(slide.Index)
                             Modify(True)
                     End Select
@@ -840,11 +839,14 @@ Public Class MainWindow
     ''' </summary>
     Private Sub ShowFrames()
         Background.Show()
+        Background.WindowState = FormWindowState.Maximized
         Paused = False
         FrameA.Opacity = 0
         FrameA.Show()
+        FrameA.WindowState = FormWindowState.Maximized
         FrameB.Opacity = 0
         FrameB.Show()
+        FrameB.WindowState = FormWindowState.Maximized
         StartA()
     End Sub
 
@@ -954,8 +956,8 @@ Public Class MainWindow
                                 If linein.StartsWith("FINISH ORIGIN") Then slide.OriginFinish = GetPoint(linein.Substring(20))
                                 If linein.StartsWith("PAN FLAG") Then slide.PanFlag = linein.Substring(20)
                                 If linein.StartsWith("PAUSE FLAG") Then slide.PauseFlag = linein.Substring(20)
-                                If linein.StartsWith("ENABLE FLAG") Then If slide.EnableFlag Then slide.EnableFlag = linein.Substring(20)
                             End If
+                            If linein.StartsWith("ENABLE FLAG") Then If slide.EnableFlag Then slide.EnableFlag = linein.Substring(20) : slide.DrawSlide()
                         End If
                     Loop
                     ChangeScreenSize(False)
@@ -1013,7 +1015,7 @@ Public Class MainWindow
                                 stwriter.WriteLine("NEW SLIDE:          " & slide.Type)
                                 stwriter.WriteLine("FILENAME:           " & slide.Filename)
                                 Textout = slide.Caption
-                                Textout = Textout.Replace(vbCrLf, "|")
+                                Textout = Textout.Replace(vbCrLf, "|").Replace(vbLf, "|")
                                 stwriter.WriteLine("CAPTION:            " & Textout)
                                 stwriter.WriteLine("POINT SIZE:         " & slide.PointSize)
                                 stwriter.WriteLine("INTERVAL1:          " & slide.Interval1)
@@ -1165,11 +1167,12 @@ Public Class MainWindow
     End Sub
 
     ''' <summary>
-    ''' Works as a selection sort over indices indexmin up to, not including, the next blank slide.
+    ''' Works as a selection sort over indices indexmin up to, not including, the next blank slide
+    ''' or indexend, whichever comes first.
     ''' Each pass swaps the slide at Index with the smallest name not below the last one chosen.
     ''' Example: names b,a,c at 5,6,7 become a,b,c after the first swap.
     ''' </summary>
-    Private Sub SortSlides(ByVal indexmin As Integer)
+    Private Sub SortSlides(ByVal indexmin As Integer, Optional ByVal indexend As Integer = Integer.MaxValue)
         'Renumbers all slides according to alphabetic sorting.
         'Does not save anything to file, but simply rearranges all the index numbers.
         'NB You can have more than one caption slide following another one
@@ -1184,7 +1187,7 @@ Public Class MainWindow
 
         Dim Index As Integer = 0
         Me.Cursor = Cursors.WaitCursor
-        IndexMax = FindnextblankslideIndex(indexmin)
+        IndexMax = Math.Min(FindnextblankslideIndex(indexmin), indexend)
         Index = indexmin
         Do
             Flag = True                       'Assume the loop ends unless a replacement is found
@@ -1297,6 +1300,7 @@ Public Class MainWindow
         Dim Files() As String                                        'Picks up the files that have been dragged into the slide area
         Dim SlideCount As Integer = pnlSlides.Controls.Count + 1    'used to reorder slides after a folder is dragged in
         Dim NewSlide As SlideType
+        If Not SelectedSlide Is Nothing Then SlideCount = SelectedSlide.Index + 1    'the dropped slides go after the selection
 
         Files = e.Data.GetData(DataFormats.FileDrop)
         For Each FX As String In Files                                          'Runs through the dragged list of files
@@ -1325,7 +1329,8 @@ Public Class MainWindow
                     Me.Cursor = Cursors.Arrow
             End Select
         Next
-        SortSlides(SlideCount)          'When a folder is dragged in, we sort the slides.
+        ' With a selection, the last dropped slide is selected, so the sort stops after it.
+        SortSlides(SlideCount, If(SelectedSlide Is Nothing, pnlSlides.Controls.Count, SelectedSlide.Index) + 1)          'When a folder is dragged in, we sort the slides.
         RedrawStartFinishPanels()
         UpdateTotalTime()
     End Sub

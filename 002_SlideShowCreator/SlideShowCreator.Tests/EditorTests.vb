@@ -8,17 +8,24 @@ Public Class EditorTests
         Run(Sub()
                 Dim Window = NewMainWindow()
                 Dim Added = AddPictures(Window, "a", "b", "c", "d")
+                Window.SetCurrentSlide(Added(0))
                 CallPrivate(Added(1), "Control_Click", Added(1).lblFilename, EventArgs.Empty)
                 Assert.False(Added(1).bEnabled)
                 Assert.Equal(Color.LightGray, Added(1).Panel1.BackColor)
                 Added(2).bEnabled = False
                 Click(Window, "menuitemRemoveSelected_Click")
                 Assert.Equal("a,d", Names(Window))
+                Assert.NotNull(Window.picPhotoStart.Image)
+                AddPictures(Window, "e", "f")
+                Assert.Equal({8, 136, 264, 392}, Slides(Window).Select(Function(S) S.Left))
                 Added(3).bEnabled = False
                 Click(Window, "menuitemEnableAll_Click")
                 Assert.True(Added(3).bEnabled)
                 Click(Window, "menuitemRemoveAll_Click")
                 Assert.Empty(Window.pnlSlides.Controls)
+                Answer("OK")
+                Click(Window, "PlayButton2_Click")
+                Assert.Equal({"Please select a slide from which to start."}, Seen)
             End Sub)
     End Sub
 
@@ -49,7 +56,7 @@ Public Class EditorTests
                 MakePicture(Inner, "f.jpg", 300, 200)
                 Dim Show = IO.Path.Combine(Folder, "show.txt")
                 File.WriteAllLines(Show, {"MAGIC LANTERN file", "{Width=1440, Height=900}", "1", "----",
-                                          MakePicture(Folder, "s.jpg", 300, 200), "3", "1", "1", "{X=0,Y=0}", "{X=0,Y=0}", "3000", "False", "True", "----"})
+                                          MakePicture(Folder, "s.jpg", 300, 200), "1", "1", "1", "{X=0,Y=0}", "{X=0,Y=0}", "3000", "False", "True", "----"})
                 Dim Window = NewMainWindow()
                 Dim Drop As New DataObject(DataFormats.FileDrop, New String() {MakePicture(Folder, "j.jpg", 300, 200), Inner, Show})
                 CallPrivate(Window, "pnlSlides_DragDrop", Window.pnlSlides, New DragEventArgs(Drop, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))

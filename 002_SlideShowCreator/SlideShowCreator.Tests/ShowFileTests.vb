@@ -32,6 +32,7 @@ Public Class ShowFileTests
                     Assert.True(.PanFlag And .bEnabled)
                 End With
                 Assert.False(Loaded(1).bEnabled)
+                Assert.Equal(Color.LightGray, Loaded(1).Panel1.BackColor)
                 Assert.Equal("{Width=1024, Height=768}  Widescreen factor = .75", Window.Label4.Text)
             End Sub)
     End Sub

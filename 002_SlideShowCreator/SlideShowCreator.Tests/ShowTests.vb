@@ -45,7 +45,7 @@ Public Class ShowTests
     End Sub
 
     <Fact>
-    Public Sub TestShowsTheCurrentSlideAloneAndComesBack()
+    Public Sub TestShowsTheCurrentSlideAloneAndComesBackAndEveryShowFillsTheScreen()
         Run(Sub()
                 Dim Window = NewMainWindow()
                 Dim Added = AddPictures(Window, "a", "b")
@@ -57,6 +57,11 @@ Public Class ShowTests
                 Assert.True(PumpUntil(Function() Not A.Visible))
                 Assert.False(testing)
                 Assert.Same(Added(0), CurrentSlide)
+                PumpUntil(Function() False, 500)                    ' back in the editor for a moment, as a user is
+                Click(Window, "Test_Click")
+                Dim Whole = Screen.PrimaryScreen.Bounds
+                Assert.True(PumpUntil(Function() A.Bounds = Whole And Frame(Window, "B").Bounds = Whole And Global.Slide_Show_Creator.My.MyProject.Forms.Background.Bounds = Whole), A.Bounds.ToString)
+                Assert.True(PumpUntil(Function() Not A.Visible))
             End Sub)
     End Sub
 

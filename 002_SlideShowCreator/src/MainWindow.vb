@@ -502,6 +502,7 @@ Public Class MainWindow
 
         pnlSlides.Controls.Clear()
         ClearStartFinishPanels()
+        CurrentSlide = Nothing
 
     End Sub
 
@@ -520,10 +521,11 @@ Public Class MainWindow
             ct = pnlSlides.Controls.Item(i)
             NotEnabled = CType(ct, Slide)
 
-            If CurrentSlide Is NotEnabled Then
-                ClearStartFinishPanels()
-            End If
             If Not NotEnabled.bEnabled Then
+                If CurrentSlide Is NotEnabled Then
+                    ClearStartFinishPanels()
+                    CurrentSlide = Nothing
+                End If
                 pnlSlides.Controls.Remove(ct)
                 ct.Dispose()
             Else
@@ -531,6 +533,12 @@ Public Class MainWindow
             End If
         End While
 
+        ' The kept slides are numbered 1, 2, ... again in their order, so that no gap is left.
+        i = 0
+        For Each thisSlide In pnlSlides.Controls.Cast(Of Slide).OrderBy(Function(s) s.Index).ToList
+            i = i + 1
+            thisSlide.Index = i
+        Next
         RepositionSlides()
     End Sub
     Private Function GetSlide(ByVal s) As Slide
@@ -684,13 +692,16 @@ Public Class MainWindow
 
     Private Sub ShowFrames()
         Background.Show()
+        Background.WindowState = FormWindowState.Maximized
 
         ' Both frames are shown at zero opacity, so neither is visible until started.
         FrameA.Opacity = 0
         FrameA.Show()
+        FrameA.WindowState = FormWindowState.Maximized
 
         FrameB.Opacity = 0
         FrameB.Show()
+        FrameB.WindowState = FormWindowState.Maximized
 
         ' Only A is started. B follows from A's Finished event.
         FrameA.Start()
@@ -741,6 +752,7 @@ Public Class MainWindow
     End Sub
 
     Private Sub LoadSlideShow(ByVal f)
+        Dim SlidesBefore As Integer = pnlSlides.Controls.Count     ' the loaded slides go after these
         Cursor = Cursors.WaitCursor
 
         Using fs As New System.IO.FileStream(f, System.IO.FileMode.Open)
@@ -772,7 +784,7 @@ Public Class MainWindow
 
                             With CType(AddSlide(textLine), Slide)
                                 ' MUST follow the sequence invoked on Save
-                                .Index = CInt(sr.ReadLine())
+                                .Index = CInt(sr.ReadLine()) + SlidesBefore
                                 .ZfactorStart = CDbl(sr.ReadLine)
                                 .ZfactorFinish = CDbl(sr.ReadLine)
                                 .OriginStart = GetPoint(sr.ReadLine)
@@ -780,6 +792,7 @@ Public Class MainWindow
                                 .Duration = CInt(sr.ReadLine())
                                 .PanFlag = CBool(sr.ReadLine)
                                 .bEnabled = CBool(sr.ReadLine)
+                                .DrawSlide()
 
                                 textLine = sr.ReadLine()
                             End With
