@@ -19,6 +19,8 @@ Public Module Program
         ShowCaption = False
         CurrentFilename = "SlideShow.mgl"
         Dim Window = Global.Magic_Lantern.My.MyProject.Forms.MainWindow
+        Window.StartPosition = FormStartPosition.Manual        ' at one place, not cascaded by the window manager
+        Window.Location = Point.Empty
         Window.Show()
         Return Window
     End Function

@@ -16,6 +16,8 @@ Public Module Program
         fadetime = 100
         pausetime = 100
         Dim Window = Global.Slide_Show_Creator.My.MyProject.Forms.MainWindow
+        Window.StartPosition = FormStartPosition.Manual        ' at one place, not cascaded by the window manager
+        Window.Location = Point.Empty
         Window.Show()
         Return Window
     End Function
