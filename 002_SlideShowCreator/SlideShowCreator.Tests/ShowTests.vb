@@ -76,8 +76,6 @@ Public Class ShowTests
                 Window.SetCurrentSlide(Added(1))
                 Click(Window, "PlayButton2_Click")
                 Dim A = Frame(Window, "A"), B = Frame(Window, "B")
-                A.Bounds = Screen.PrimaryScreen.Bounds            ' as a window manager maximizes them
-                B.Bounds = Screen.PrimaryScreen.Bounds
                 Assert.True(PumpUntil(Function() A.Timer2.Enabled))
                 A.BringToFront()                                    ' the click lands on the slide being shown
                 Dim At = Centre(A.PictureBox1)
