@@ -38,6 +38,8 @@ Public Class EditorTests
                 Assert.Equal(ScreenSize.Width / 640, Slide.ZfactorFinish)
                 Window.NumericUpDown3.Value = 3
                 Assert.Equal(3000, Slide.Interval3)
+                Click(Window, "menuitemRemoveAll_Click")
+                Assert.False(Window.picPhotoStart.Visible Or Window.picPhotoFinish.Visible)    ' nothing left to click or wheel
             End Sub)
     End Sub
 

@@ -51,6 +51,13 @@ Public Class ShowFileTests
                 CallPrivate(Window, "LoadSlideShow", Path)
                 Assert.Equal({"This file is either corrupt or not a Magic Lantern file."}, Seen)
                 Assert.Empty(Window.pnlSlides.Controls)
+                Dim Broken = IO.Path.Combine(NewFolder(), "broken.mgl")
+                File.WriteAllLines(Broken, {"MAGIC LANTERN file", "NEW SLIDE:          BLANK", "INTERVAL1:"})
+                Answer("Open", Sub(Box) TypeFileName(Box, Broken))
+                Answer("OK")
+                Click(Window, "menuitemLoadNewSlideShow_Click")
+                Assert.Equal("This file is either corrupt or not a Magic Lantern file.", Seen.Last)
+                Assert.Equal("SlideShow.mgl *", Window.Text)        ' a show read in part is not that file
             End Sub)
     End Sub
 

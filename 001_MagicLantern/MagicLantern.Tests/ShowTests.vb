@@ -56,14 +56,17 @@ Public Class ShowTests
                 Dim Slide1 = QuickSlide(Window, MakePicture(Folder, "a.jpg", 640, 480))
                 Dim Slide2 = QuickSlide(Window, MakePicture(Folder, "b.jpg", 640, 480))
                 Slide1.Interval2 = 60000 : Slide2.Interval2 = 60000
+                Global.Magic_Lantern.My.MySettings.Default.FadeTime = 1
                 Window.SetSelectedSlide(Slide2)
                 Click(Window, "PlayButton2_Click")
                 Dim A = Frame(Window, "A")
                 Assert.True(PumpUntil(Function() A.Opacity > 0.9))
                 CallPrivate(A, "FrameType_KeyDown", A, New KeyEventArgs(Keys.Left))
                 Assert.True(PumpUntil(Function() CurrentSlide Is Slide1))
+                CallPrivate(A, "FrameType_KeyDown", A, New KeyEventArgs(Keys.Right))    ' reaches the slide fading out
                 Dim B = Frame(Window, "B")
                 Assert.True(PumpUntil(Function() B.Opacity > 0.9))
+                Assert.Same(Slide1, CurrentSlide)
                 CallPrivate(B, "FrameType_KeyDown", B, New KeyEventArgs(Keys.Right))
                 Assert.True(PumpUntil(Function() CurrentSlide Is Slide2))
                 Assert.False(B.Label1.Visible)

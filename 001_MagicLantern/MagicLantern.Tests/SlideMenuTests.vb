@@ -76,9 +76,12 @@ Public Class SlideMenuTests
                 For Each Name In {"a", "b", "c", "d"}
                     AddPicture(Window, MakePicture(Folder, Name & ".jpg", 300, 200)).EnableFlag = Name <> "b" And Name <> "c"
                 Next
+                CallPrivate(Window, "UpdateTotalTime")
+                Assert.Equal("Total time = 1 minutes", Window.Label5.Text)
                 Click(Window, "menuitemRemoveSelected_Click")
                 Assert.Equal("a,d", Names(Window))
                 Assert.Equal({1, 2}, Slides(Window).Select(Function(S) S.Index))
+                Assert.Equal("Total time = 0 minutes", Window.Label5.Text)
                 Click(Window, "menuitemRemoveAll_Click")
                 Assert.Empty(Window.pnlSlides.Controls)
                 Assert.False(Modified)

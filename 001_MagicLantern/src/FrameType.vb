@@ -39,6 +39,7 @@ Public Class FrameType
 
     Public Sub Finish()
         Me.Opacity = 0
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = Nothing
         Timer1.Enabled = False
     End Sub
@@ -60,6 +61,8 @@ Public Class FrameType
                 End If
                 Exit Select
             Case Keys.Right
+                ' A slide already fading out has moved the show on, so phase 5 must not run twice.
+                If phase = 6 Then Exit Select
                 If showingmovie Then mMediaControl.mediaClose()
                 ' Skipping goes straight to phase 5 with no pause, so a slide's PauseFlag is
                 ' ignored when the user moves on.
@@ -70,6 +73,7 @@ Public Class FrameType
                 phase = 5
                 Exit Select
             Case Keys.Left
+                If phase = 6 Then Exit Select
                 If showingmovie Then mMediaControl.mediaClose()
                 BackOneSlide = True
                 Paused = False
@@ -117,6 +121,7 @@ Public Class FrameType
                 phase = 5
             Case MouseButtons.Middle
                 Paused = Not Paused
+                If showingmovie Then If Paused Then mMediaControl.mediaPause() Else mMediaControl.mediaPlay(-1, -1)
         End Select
 
 
@@ -201,6 +206,7 @@ Public Class FrameType
                 PictureBox1.Height = pixelheight * z1
                 PictureBox1.Width = pixelwidth * z1
                 PictureBox1.Location = New Point(ox1, oy1)
+                If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
                 ' Copying the bitmap lets the file-backed one be disposed straight away, which
                 ' releases the image file.
                 Using b As Bitmap = New Bitmap(S.Filename)
@@ -213,6 +219,7 @@ Public Class FrameType
                 PictureBox1.Refresh()
                 PictureBox1.Show()
             Case "MOVIE"
+                If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
                 PictureBox1.Image = Nothing
                 If ShowCaption Then Label1.Show() Else Label1.Hide()
                 mMediaControl.mediaOpen(S.Filename, PictureBox1.Handle.ToString)
@@ -363,6 +370,7 @@ Public Class FrameType
                     If Not showingmovie Then Me.Opacity = fraction
                 Else
                     Me.Opacity = 0
+                    If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
                     PictureBox1.Image = Nothing
                     If testing Then
                         MainWindow.KeyPressed(Keys.Escape)

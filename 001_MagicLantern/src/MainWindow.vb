@@ -61,8 +61,8 @@ Public Class MainWindow
         mMediaControl.mediaAlias("Movie")
         Args = System.Environment.GetCommandLineArgs()
         ' The match ignores case and needs the last four characters to be ".mgl"; any other
-        ' argument is ignored.
-        If Args.Count > 1 AndAlso LCase(Microsoft.VisualBasic.Right(Args(1), 4)) = ".mgl" Then LoadSlideShow(Args(1))
+        ' argument is ignored. A show read whole is the current, unmodified file.
+        If Args.Count > 1 AndAlso LCase(Microsoft.VisualBasic.Right(Args(1), 4)) = ".mgl" AndAlso LoadSlideShow(Args(1)) Then CurrentFilename = Args(1) : Modify(False)
     End Sub
 
     Private Sub StartA()
@@ -291,8 +291,12 @@ Public Class MainWindow
                             RemoveSlide(slide.Index)
                             Modify(True)
                     End Select
+                    CursorPos = -1                        'the drag is over, so no insertion marker is painted
+                    PreviousCursorPos = -1
+                    pnlSlides.Invalidate()
                 Finally
                     If Not BorrowedForm Is Nothing Then BorrowedForm.Dispose()
+                    Bitmap.Dispose()
                 End Try
             End If
         End If
@@ -311,6 +315,7 @@ Public Class MainWindow
                 pnlSlides.Controls.Remove(Ctrl)
                 RecalculateIndices()
                 RepositionSlides()
+                UpdateTotalTime()
                 Exit For
             End If
         Next
@@ -414,8 +419,11 @@ Public Class MainWindow
     End Sub
 
     Private Sub ClearStartFinishPanels()        'clears the start and end photos
+        If Not picPhotoStart.Image Is Nothing Then picPhotoStart.Image.Dispose()
         picPhotoStart.Image = Nothing
         picPhotoFinish.Image = Nothing
+        picPhotoStart.Hide()                    'with no slide to frame, the previews take no clicks or wheel turns
+        picPhotoFinish.Hide()
         CheckBox1.Checked = False
         NumericUpDown1.Value = 0
     End Sub
@@ -428,6 +436,7 @@ Public Class MainWindow
         Try
             ' The copy lets the slide's bitmap be disposed straight away. Both picture boxes share
             ' the copy.
+            If Not picPhotoStart.Image Is Nothing Then picPhotoStart.Image.Dispose()
             picPhotoStart.Image = New Bitmap(Bitmap)           'Setting both start and finish images to Bitmap gives a garbled result.
             picPhotoFinish.Image = picPhotoStart.Image
         Finally
@@ -492,6 +501,7 @@ Public Class MainWindow
         Loop Until OnePassed
         RecalculateIndices()
         RepositionSlides()
+        UpdateTotalTime()
 
     End Sub
 
@@ -884,11 +894,12 @@ Public Class MainWindow
             OpenFileDialog1.FileName = ""
             If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 RemoveSlides(True)
-                LoadSlideShow(OpenFileDialog1.FileName)
-                CurrentFilename = OpenFileDialog1.FileName
-                ' Loading marks the show modified many times, so the flag is cleared only after it
-                ' finishes.
-                Modify(False)
+                If LoadSlideShow(OpenFileDialog1.FileName) Then
+                    CurrentFilename = OpenFileDialog1.FileName
+                    ' Loading marks the show modified many times, so the flag is cleared only after
+                    ' the whole file has been read.
+                    Modify(False)
+                End If
             End If
         End If
 
@@ -910,9 +921,10 @@ Public Class MainWindow
     ''' <summary>
     ''' The first line must read exactly "MAGIC LANTERN file", and every value starts at character
     ''' 20. A line that matches a label but is shorter than 20 characters throws and reports the
-    ''' file as corrupt. Slides added before a failing line stay in the panel.
+    ''' file as corrupt. Slides added before a failing line stay in the panel. True when the whole
+    ''' file was read.
     ''' </summary>
-    Private Sub LoadSlideShow(ByVal f)
+    Private Function LoadSlideShow(ByVal f) As Boolean
 
         Dim linein As String
         Dim slide As SlideType = Nothing
@@ -963,6 +975,7 @@ Public Class MainWindow
                     ChangeScreenSize(False)
                     UpdateTotalTime()
                     CheckBox3.Checked = ShowCaption
+                    LoadSlideShow = True
                 Catch
                     MsgBox("This file is either corrupt or not a Magic Lantern file.")
                 End Try
@@ -970,7 +983,7 @@ Public Class MainWindow
         End Using
         Me.Cursor = Cursors.Arrow
 
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Parses Size.ToString output, e.g. "{Width=1024, Height=768}": Val reads 1024 and stops at
@@ -1309,9 +1322,8 @@ Public Class MainWindow
                     AddSlide("IMAGE", True).Filename = FX
                 Case IsMovie(FX)
                     AddSlide("MOVIE", True).Filename = FX
-                ' Only .txt names are loaded as slide shows here; .mgl files dropped on the panel
-                ' match no case.
-                Case IsTextfile(FX)
+                ' Shows are loaded from .mgl files, and from .txt names too.
+                Case IsTextfile(FX), LCase(FX).EndsWith(".mgl")
                     LoadSlideShow(FX)
                 Case IO.Directory.Exists(FX)
                     Me.Cursor = Cursors.WaitCursor

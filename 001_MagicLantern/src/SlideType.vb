@@ -102,7 +102,7 @@ Public Class SlideType
                         Caption = Caption.TrimStart
                         Caption = Caption.TrimEnd
 
-                        While Caption.IndexOf("&") > 0  ' the character & doesnt print ins labels
+                        While Caption.IndexOf("&") >= 0  ' the character & doesnt print ins labels
                             Caption = Caption.Substring(0, Caption.IndexOf("&")) & "and" & Caption.Substring(Caption.IndexOf("&") + 1)
                         End While
                 End Select
@@ -150,14 +150,16 @@ Public Class SlideType
         ' 100. PointSize 36 draws at 18 points.
         DiagramGraphics.DrawString(Caption, Font, Brushes.LightGray, 100 - CLng(StringSize.Width) \ 2, 100 - CLng(StringSize.Height) \ 2)
         CreateThumbnail(DiagramImage)
+        DiagramGraphics.Dispose() : Font.Dispose() : DiagramImage.Dispose()
     End Sub
 
     Private Sub CreateThumbnail(ByVal Image)
-        Dim Factor As Double = picSlide.Width / ImageWidth
+        Dim Factor As Double = picSlide.Width / Image.Width
         ' The image is fitted inside picSlide keeping its aspect. A 4000x3000 image in the 82x82
         ' box gives Factor 0.0205 and a thumbnail of about 82x62.
-        If ImageHeight * Factor > picSlide.Height Then Factor = picSlide.Height / ImageHeight
-        picSlide.Image = Image.GetThumbnailImage(ImageWidth * Factor, ImageHeight * Factor, Nothing, System.IntPtr.Zero)
+        If Image.Height * Factor > picSlide.Height Then Factor = picSlide.Height / Image.Height
+        If picSlide.Image IsNot Nothing Then picSlide.Image.Dispose()
+        picSlide.Image = Image.GetThumbnailImage(Image.Width * Factor, Image.Height * Factor, Nothing, System.IntPtr.Zero)
     End Sub
 
     Public Sub SetDefaultFactors()
@@ -319,8 +321,8 @@ Public Class SlideType
             Interval2 = Interval2 + 4000 * ZFactorTemp * 100 / My.Settings.ZoomSpeed
             Interval2 = Interval2 + 10 * Distance * 100 / My.Settings.PanSpeed
         End If
-        ' Each pass replaces the first "&" with "and", and only while that first "&" is past
-        ' position 0. Labels would otherwise take "&" as a mnemonic prefix and hide it.
+        ' Each pass replaces the first "&" with "and". Labels would otherwise take "&" as a
+        ' mnemonic prefix and hide it.
         Interval2 = 500 * (Interval2 \ 500)
     End Sub
 
@@ -356,7 +358,7 @@ Public Class SlideType
         ' Get the Control object that was clicked.
         Dim ctrl As Control = DirectCast(sender, Control)
         Dim e1 As MouseEventArgs = New MouseEventArgs(e.Button, _
-            e.Clicks, e.X + ctrl.Top, e.Y + ctrl.Left, e.Delta)
+            e.Clicks, e.X + ctrl.Left, e.Y + ctrl.Top, e.Delta)
 
         ' Send a MouseDown event with revised mouse coordinates.
         RaiseEvent SlideMouseDown(Me, e1)

@@ -490,7 +490,7 @@ Module mMediaControl
         Else
             ' The reply holds four space-separated numbers: left, top, width and height. For
             ' example, "0 0 640 480" gives X=0, Y=0, Width=640, Height=480.
-            Arr = Split(strReturn, " ")
+            Arr = Split(Trim(Replace(strReturn, Chr(0), "")), " ")
             ' Assigning to the function name sets the return value. On error or with no alias, an
             ' all-zero Rectangle is returned.
             mediaGetDimentions.X = Arr(0)
