@@ -58,9 +58,9 @@ Public Class EditorTests
                 File.WriteAllLines(Show, {"MAGIC LANTERN file", "{Width=1440, Height=900}", "1", "----",
                                           MakePicture(Folder, "s.jpg", 300, 200), "1", "1", "1", "{X=0,Y=0}", "{X=0,Y=0}", "3000", "False", "True", "----"})
                 Dim Window = NewMainWindow()
-                Dim Drop As New DataObject(DataFormats.FileDrop, New String() {MakePicture(Folder, "j.jpg", 300, 200), Inner, Show})
+                Dim Drop As New DataObject(DataFormats.FileDrop, New String() {MakePicture(Folder, "j.jpg", 300, 200), MakePicture(Folder, "K.JPG", 300, 200), Inner, Show})
                 CallPrivate(Window, "pnlSlides_DragDrop", Window.pnlSlides, New DragEventArgs(Drop, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
-                Assert.Equal("j,f,s", Names(Window))
+                Assert.Equal("j,K,f,s", Names(Window))
             End Sub)
     End Sub
 
@@ -115,6 +115,9 @@ Public Class EditorTests
         Run(Sub()
                 Dim Window = NewMainWindow()
                 Dim Slide = AddPictures(Window, "a")(0)
+                For Each Handler In {"pNLPhotoStart_MouseDown", "picPhotoStart_MouseMove", "picPhotoStart_MouseUp", "picPhotoFinish_MouseWheel"}
+                    CallPrivate(Window, Handler, Window.picPhotoStart, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 120))    ' no slide chosen yet
+                Next
                 Window.SetCurrentSlide(Slide)
                 Dim Before = Slide.OriginFinish
                 Dim From = Centre(Window.picPhotoFinish)

@@ -66,6 +66,7 @@ Public Class FrameType
 
         z1 = s.ZfactorStart
         z2 = s.ZfactorFinish
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = Image.FromFile(s.FileName)
         s = Nothing
 

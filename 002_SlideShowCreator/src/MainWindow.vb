@@ -156,6 +156,7 @@ Public Class MainWindow
     End Sub
 
     Private Sub pNLPhotoStart_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picPhotoStart.MouseDown
+        If CurrentSlide Is Nothing Then Exit Sub                ' nothing to frame yet
         ' Save current location
         StartPos = e.Location
 
@@ -198,6 +199,7 @@ Public Class MainWindow
         ' Handles scroll wheel
         Dim ZfactorOld As Double
 
+        If CurrentSlide Is Nothing Then Exit Sub
         ZfactorOld = CurrentSlide.ZfactorStart
         ' One wheel notch reports Delta 120. One notch up multiplies by 1.1 and one down divides
         ' by 1.1. A Delta of 240 multiplies by 2.2, not 1.21.
@@ -221,6 +223,7 @@ Public Class MainWindow
     End Sub
 
     Private Sub picPhotoFinish_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picPhotoFinish.MouseDown
+        If CurrentSlide Is Nothing Then Exit Sub
         ' Save current location
         StartPos = e.Location
 
@@ -255,6 +258,7 @@ Public Class MainWindow
         ' Handles scroll wheel
         Dim ZfactorOld As Double
 
+        If CurrentSlide Is Nothing Then Exit Sub
         ZfactorOld = CurrentSlide.ZfactorFinish
         If e.Delta > 0 Then
             CurrentSlide.ZfactorFinish *= e.Delta / 120 * 1.1
@@ -298,7 +302,7 @@ Public Class MainWindow
 
                 ' Create an image of the slide from a bitmap
                 slideimage = CType(sender, Slide)
-                CurrentPanelPos = pnlSlides.AutoScrollPosition.X
+                CurrentPanelPos = 0 - pnlSlides.AutoScrollPosition.X
                 With slideimage
                     baImage = New Bitmap(.DisplayRectangle.Width, .DisplayRectangle.Height)
                     MouseOffsetX = e.X
@@ -409,6 +413,10 @@ Public Class MainWindow
                             End If
                         End With
                     End Using
+                    baImage.Dispose()
+                    CursorPos = -1                          ' the drag is over, so no gap marker is painted
+                    PreviousCursorPos = -1
+                    pnlSlides.Invalidate()
 
                     Me.pnlSlides.AutoScrollPosition = New Point(CurrentPanelPos, 0)
                 End With
@@ -500,9 +508,11 @@ Public Class MainWindow
 
     Public Sub RemoveAllSlides()
 
+        Dim Removed As New List(Of Control)(pnlSlides.Controls.Cast(Of Control))
         pnlSlides.Controls.Clear()
         ClearStartFinishPanels()
         CurrentSlide = Nothing
+        Removed.ForEach(Sub(ctl) ctl.Dispose())             ' each slide lets go of its pictures
 
     End Sub
 
@@ -572,6 +582,7 @@ Public Class MainWindow
         ' earlier.
         Dim distance As Integer
 
+        If CurrentSlide Is Nothing Then Exit Sub
         With CurrentSlide
 
             .PanFlag = False
@@ -954,11 +965,10 @@ Public Class MainWindow
 
         files = CType(e.Data.GetData(DataFormats.FileDrop), String())
         For Each File As String In files
-            ' EndsWith is case-sensitive here, so names ending in ".JPG" or ".TXT" fall through to
-            ' the folder check and are ignored. GetFiles below matches regardless of case.
-            If File.EndsWith(".jpg") Then
+            ' Extensions match in any case, ".JPG" as ".jpg".
+            If LCase(File).EndsWith(".jpg") Then
                 AddSlide(File)
-            ElseIf File.EndsWith(".txt") Then
+            ElseIf LCase(File).EndsWith(".txt") Then
                 LoadSlideShow(File)
             ElseIf IO.Directory.Exists(File) Then
                 ' this is a Directory

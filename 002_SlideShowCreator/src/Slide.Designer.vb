@@ -9,6 +9,8 @@ Partial Class Slide
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
+            If disposing AndAlso bmBitMap IsNot Nothing Then bmBitMap.Dispose()           ' lets go of the picture file
+            If disposing AndAlso picSlide.Image IsNot Nothing Then picSlide.Image.Dispose()
         Finally
             MyBase.Dispose(disposing)
         End Try
