@@ -86,7 +86,7 @@ Public Class FrameType
         End Select
     End Sub
 
-    Private Sub PictureBox1_MouseClick1(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _
+    Private Sub PictureBox1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _
        Me.MouseClick, PictureBox1.MouseClick, Label1.MouseClick, Label2.MouseClick
         ' The click that ends a drag must not also change slide.
         If DragInProgress Then
@@ -148,7 +148,7 @@ Public Class FrameType
         PictureBox1.Refresh()
     End Sub
 
-    Private Sub Picturebox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
+    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
         Handles PictureBox1.MouseMove
         If Not Paused Then Return
         Select Case e.Button

@@ -115,7 +115,7 @@ Public Class EditorTests
         Run(Sub()
                 Dim Window = NewMainWindow()
                 Dim Slide = AddPictures(Window, "a")(0)
-                For Each Handler In {"pNLPhotoStart_MouseDown", "picPhotoStart_MouseMove", "picPhotoStart_MouseUp", "picPhotoFinish_MouseWheel"}
+                For Each Handler In {"picPhotoStart_MouseDown", "picPhotoStart_MouseMove", "picPhotoStart_MouseUp", "picPhotoFinish_MouseWheel"}
                     CallPrivate(Window, Handler, Window.picPhotoStart, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 120))    ' no slide chosen yet
                 Next
                 Window.SetCurrentSlide(Slide)

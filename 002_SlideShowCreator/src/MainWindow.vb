@@ -40,7 +40,7 @@ Public Class MainWindow
         AddHandler X768WideToolStripMenuItem.Click, AddressOf X768WideToolStripMenuItem_Click
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MainWindow_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ScreenSize.Width = 1440
         ScreenSize.Height = 900
         WsFactor = 1.0
@@ -155,7 +155,7 @@ Public Class MainWindow
         End With
     End Sub
 
-    Private Sub pNLPhotoStart_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picPhotoStart.MouseDown
+    Private Sub picPhotoStart_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picPhotoStart.MouseDown
         If CurrentSlide Is Nothing Then Exit Sub                ' nothing to frame yet
         ' Save current location
         StartPos = e.Location
@@ -167,7 +167,7 @@ Public Class MainWindow
         DraggingStart = True
     End Sub
 
-    Private Sub pNLPhotoStart_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picPhotoStart.MouseEnter
+    Private Sub picPhotoStart_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picPhotoStart.MouseEnter
         ' Wheel input goes to the focused control, so hovering gives focus and the wheel zooms
         ' without a click.
         picPhotoStart.Focus()
@@ -195,7 +195,7 @@ Public Class MainWindow
         SetPanFlag()
 
     End Sub
-    Private Sub picPhotoStart_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlPhotoStart.MouseWheel
+    Private Sub pnlPhotoStart_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlPhotoStart.MouseWheel
         ' Handles scroll wheel
         Dim ZfactorOld As Double
 
@@ -617,7 +617,7 @@ Public Class MainWindow
 
     ''' <summary>
     ''' Image is Nothing until a slide is selected, and CurrentSlide is read only after that check.
-    ''' Form1_Load reaches here through ChangeScreenSize before any selection.
+    ''' MainWindow_Load reaches here through ChangeScreenSize before any selection.
     ''' </summary>
     Private Sub ReDrawPhotoStart()
         ' Redraw Start image in the drag panel
