@@ -281,12 +281,12 @@ Public Class MainWindow
     ' STuff to handle Slides
     ' ================================================================
     Private Sub OnSlideMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
-        Dim slideimage As Slide
+        Dim DraggedSlide As Slide
         Dim fBackImage As Form
         Dim baImage As Bitmap
         Dim MouseOffsetX As Integer
         Dim MouseOffsetY As Integer
-        Dim Floating As Boolean
+        Dim Repaint As Boolean
         Dim CurrentPos As Integer
         Dim CurrentPanelPos As Integer
 
@@ -301,9 +301,9 @@ Public Class MainWindow
                 ' RIGHT button down.
 
                 ' Create an image of the slide from a bitmap
-                slideimage = CType(sender, Slide)
+                DraggedSlide = CType(sender, Slide)
                 CurrentPanelPos = 0 - pnlSlides.AutoScrollPosition.X
-                With slideimage
+                With DraggedSlide
                     baImage = New Bitmap(.DisplayRectangle.Width, .DisplayRectangle.Height)
                     MouseOffsetX = e.X
                     MouseOffsetY = e.Y
@@ -325,7 +325,7 @@ Public Class MainWindow
                             .Show()
 
 
-                            Floating = False
+                            Repaint = False
 
                             ' Polls the physical right button instead of waiting for MouseUp,
                             ' because the whole drag runs inside this handler. The UI only updates
@@ -337,14 +337,14 @@ Public Class MainWindow
                                 ' Move the panel left and right if we go off the edge
                                 If CurrentPos < 0 And pnlSlides.HorizontalScroll.Value >= 16 Then
                                     pnlSlides.HorizontalScroll.Value -= 16
-                                    Floating = True
+                                    Repaint = True
                                 End If
 
                                 If CurrentPos > 900 And pnlSlides.HorizontalScroll.Value < pnlSlides.HorizontalScroll.Maximum Then
                                     ' at 900 a change is registered
 
                                     pnlSlides.HorizontalScroll.Value += 16
-                                    Floating = True
+                                    Repaint = True
                                 End If
 
                                 ' Gap under the floating slide. Gap k lies between slide k and
@@ -354,16 +354,16 @@ Public Class MainWindow
                                 CursorPos = (.Location.X - Location.X + pnlSlides.HorizontalScroll.Value + 120) \ SlideSpace
                                 If CursorPos <> PreviousCursorPos Then
                                     PreviousCursorPos = CursorPos
-                                    Floating = True
+                                    Repaint = True
                                 End If
 
 
                                 ' Repaints and pumps messages only when the scroll or the gap
                                 ' changed, so the marker moves without a redraw on every poll.
-                                If Floating Then
+                                If Repaint Then
                                     pnlSlides.Invalidate()
                                     Application.DoEvents()
-                                    Floating = False
+                                    Repaint = False
                                 End If
 
                             Loop
@@ -493,17 +493,17 @@ Public Class MainWindow
     End Sub
 
     Public Function AddSlide(ByVal strFileName As String)
-        Dim UserControl As New Slide(strFileName)
+        Dim NewSlide As New Slide(strFileName)
 
         ' Index is 1-based and set before Add, so a new slide goes after the existing ones.
-        UserControl.Index = pnlSlides.Controls.Count + 1
-        SetDefaultFactors(UserControl)
+        NewSlide.Index = pnlSlides.Controls.Count + 1
+        SetDefaultFactors(NewSlide)
 
-        pnlSlides.Controls.Add(UserControl)
+        pnlSlides.Controls.Add(NewSlide)
 
-        AddHandler UserControl.SlideMouseDown, AddressOf OnSlideMouseDown
+        AddHandler NewSlide.SlideMouseDown, AddressOf OnSlideMouseDown
 
-        Return UserControl
+        Return NewSlide
     End Function
 
     Public Sub RemoveAllSlides()
@@ -517,8 +517,7 @@ Public Class MainWindow
     End Sub
 
     Public Sub RemoveDisabledSlides()
-        Dim ct As Control
-        Dim NotEnabled As Slide
+        Dim thisSlide As Slide
 
         Dim i As Integer
 
@@ -528,16 +527,15 @@ Public Class MainWindow
         ' one place.
         While i < pnlSlides.Controls.Count
 
-            ct = pnlSlides.Controls.Item(i)
-            NotEnabled = CType(ct, Slide)
+            thisSlide = CType(pnlSlides.Controls.Item(i), Slide)
 
-            If Not NotEnabled.bEnabled Then
-                If CurrentSlide Is NotEnabled Then
+            If Not thisSlide.bEnabled Then
+                If CurrentSlide Is thisSlide Then
                     ClearStartFinishPanels()
                     CurrentSlide = Nothing
                 End If
-                pnlSlides.Controls.Remove(ct)
-                ct.Dispose()
+                pnlSlides.Controls.Remove(thisSlide)
+                thisSlide.Dispose()
             Else
                 i = i + 1
             End If
