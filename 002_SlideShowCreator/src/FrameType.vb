@@ -68,7 +68,6 @@ Public Class FrameType
         z2 = s.ZfactorFinish
         If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         PictureBox1.Image = Image.FromFile(s.FileName)
-        s = Nothing
 
         PictureBox1.Height = CInt(pixelheight * z1)
         PictureBox1.Width = CInt(pixelwidth * z1)

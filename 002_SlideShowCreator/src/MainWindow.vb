@@ -368,7 +368,7 @@ Public Class MainWindow
 
                             Loop
 
-                            CurrentPos = CType(sender, Slide).Index
+                            CurrentPos = DraggedSlide.Index
 
                             ' Set the new indexes between current and new location and repaint panel to show changes
                             If CursorPos > CurrentPos Or CursorPos < CurrentPos - 1 Then
@@ -928,12 +928,10 @@ Public Class MainWindow
     Private Sub menuitemAddIndividual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuitemAddIndividual.Click
         Dim NewFiles As New OpenFileDialog
         Dim i As Integer
-        Dim intWhich As Integer
 
         NewFiles.Multiselect = True
         NewFiles.Filter = "JPEG files (*.jpg)|*.jpg"
 
-        intWhich = 0
         If NewFiles.ShowDialog = Windows.Forms.DialogResult.OK Then
             Cursor = Cursors.WaitCursor
             For i = 0 To NewFiles.FileNames.Length - 1
