@@ -7,7 +7,7 @@ Public Class MainWindow
     Private DraggingStart As Boolean = False     'flag indicating mouse drag in progress
     Private DraggingStartLocation As Point       'position of mouse at start of drag
     Private DraggingFinish As Boolean = False
-    Private draggingFinishLocation As Point
+    Private DraggingFinishLocation As Point
 
     Private ScaleFactor As Double            'scales from 'natural' size (eg on a 1024x768 monitor) to the size of display boxes for start and finish images.
     Private WithEvents FrameA As New FrameType
@@ -217,7 +217,7 @@ Public Class MainWindow
                     BorrowedForm.Location = New Point(MousePosition.X - BitmapX, MousePosition.Y - BitmapY)    'Builds borrowedform on top of 'slide'
                     BorrowedForm.ShowInTaskbar = False
                     BorrowedForm.Show()
-                    Dim Modified As Boolean = False
+                    Dim Repaint As Boolean = False
                     Dim DisplaceY As Integer
                     Dim HScroll As Windows.Forms.HScrollProperties
                     Dim RelativeX As Integer
@@ -248,12 +248,12 @@ Public Class MainWindow
                                 If RelativeX < 0 And pnlSlides.HorizontalScroll.Value >= 16 Then    'ie near left end of visible panel
                                     HScroll = pnlSlides.HorizontalScroll
                                     HScroll.Value -= 4
-                                    Modified = True
+                                    Repaint = True
                                 End If
                                 If RelativeX > 900 And pnlSlides.HorizontalScroll.Value < pnlSlides.HorizontalScroll.Maximum - 16 Then
                                     HScroll = pnlSlides.HorizontalScroll
                                     HScroll.Value += 4
-                                    Modified = True
+                                    Repaint = True
                                 End If
                                 ' Worked example: ghost left edge 300 pixels right of the window,
                                 ' scroll 0, gives (300 + 120) \ 128 = slot 3. That is the gap
@@ -262,14 +262,14 @@ Public Class MainWindow
                                 CursorPos = RelativeScroll \ SlideSpace
                                 If CursorPos <> PreviousCursorPos Then
                                     PreviousCursorPos = CursorPos
-                                    Modified = True
+                                    Repaint = True
                                 End If
-                                If Modified Then
+                                If Repaint Then
                                     pnlSlides.Invalidate()
                                     ' Without DoEvents the insertion marker and scrolled panel
                                     ' would not repaint while the loop holds the UI thread.
                                     Application.DoEvents()
-                                    Modified = False
+                                    Repaint = False
                                 End If
                             Case CursorOver             'user has dragged the slide onto the DELETE cross. Set ready to remove slides
                                 BorrowedForm.Show()
@@ -1194,8 +1194,7 @@ Public Class MainWindow
         Dim IndexMax As Integer                 'Highest newly sorted index number
         Dim AlphaMin = ""                       'Alphanumeric name assigned to this index
         Dim AlphaTest As String                 'Used when searching for alphanumeric name of consecutive name
-        ' This local shadows the MoveSlide method inside this routine.
-        Dim MoveSlide As SlideType = Nothing    'Pointer to slide whose index is about to be changed
+        Dim ChangingSlide As SlideType = Nothing 'Pointer to slide whose index is about to be changed
         Dim PreviousSlide As SlideType = Nothing 'Pointer to slide chosen during search loop for compatible filename
 
         Dim Index As Integer = 0
@@ -1209,7 +1208,7 @@ Public Class MainWindow
             AlphaTest = "zzzzzzz"
             For Each Ctrl As Control In pnlSlides.Controls      'Locate the slide with the current value of index
                 Dim testSlide As SlideType = Ctrl
-                If testSlide.Index = Index Then MoveSlide = testSlide
+                If testSlide.Index = Index Then ChangingSlide = testSlide
             Next
             For Each Ctrl As Control In pnlSlides.Controls      'Locate the slide with matching filename and correct index
                 Dim testSlide As SlideType = Ctrl
@@ -1222,7 +1221,7 @@ Public Class MainWindow
             Next
             If AlphaTest <> "zzzzzzz" Then          'If the search was successful, then swap slide and previous slide numbers
                 Flag = False
-                MoveSlide.Index = PreviousSlide.Index
+                ChangingSlide.Index = PreviousSlide.Index
                 PreviousSlide.Index = Index
                 Index += 1
                 AlphaMin = AlphaTest
@@ -1445,7 +1444,7 @@ Public Class MainWindow
 
     Private Sub picPhotoFinish_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picPhotoFinish.MouseDown
         DraggingFinish = True
-        draggingFinishLocation = e.Location
+        DraggingFinishLocation = e.Location
     End Sub
 
     Private Sub picPhotoFinish_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picPhotoFinish.MouseMove
@@ -1454,8 +1453,8 @@ Public Class MainWindow
             Dim NewY As Integer
             NewX = picPhotoFinish.Location.X                           'Old position
             NewY = picPhotoFinish.Location.Y
-            NewX += e.Location.X - draggingFinishLocation.X            'Amount by which mouse moves
-            NewY += e.Location.Y - draggingFinishLocation.Y
+            NewX += e.Location.X - DraggingFinishLocation.X            'Amount by which mouse moves
+            NewY += e.Location.Y - DraggingFinishLocation.Y
             SelectedSlide.OriginFinish.X = NewX * ScaleFactor                   'Set up the new 'origin'
             SelectedSlide.OriginFinish.Y = NewY * ScaleFactor
             picPhotoFinish.Location = New Point(NewX, NewY)            'The image is 'dragged' across to its new location
