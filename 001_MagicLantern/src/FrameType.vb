@@ -45,8 +45,7 @@ Public Class FrameType
     End Sub
 
     Private Sub FrameType_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        Dim inp As Keys = e.KeyCode
-        Select Case inp
+        Select Case e.KeyCode
             Case Keys.Space
                 ' Pause only toggles once the fade-in has finished.
                 If phase > 1 Then
@@ -227,8 +226,7 @@ Public Class FrameType
                 ' Phase 3 then lasts exactly as long as the movie.
                 CurrentSlide.Interval2 = mMediaControl.mediaGetLength
 
-                Dim r As New Rectangle
-                r = mMediaControl.mediaGetDimentions
+                Dim r As Rectangle = mMediaControl.mediaGetDimentions
                 ' Fits the movie on screen without enlarging it: 640x480 on 1920x1080 gives 3,
                 ' then 2.25, capped to 1, centred at (640, 300).
                 Dim scalefactor As Double = ScreenSize.Width / r.Width
@@ -244,8 +242,6 @@ Public Class FrameType
 
 
         End Select
-
-        S = Nothing
 
         BackOneSlide = False
 

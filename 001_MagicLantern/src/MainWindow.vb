@@ -39,8 +39,7 @@ Public Class MainWindow
     Private Sub MainWindow_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         CheckBox3.Checked = ShowCaption
         Dim Args As String()
-        Dim desktop_rectangle As New Rectangle
-        desktop_rectangle = Screen.PrimaryScreen.Bounds                       'Set the variables to define the primary screen region
+        Dim desktop_rectangle As Rectangle = Screen.PrimaryScreen.Bounds      'Set the variables to define the primary screen region
         ScreenSize.Width = desktop_rectangle.Width
         ScreenSize.Height = desktop_rectangle.Height
         WsFactor = 1                                                          'ie screen size is currently capturing the entire screen
@@ -1175,7 +1174,7 @@ Public Class MainWindow
         Dim IndexMin As Integer = SelectedSlide.Index
         ' A selected blank separator is not itself sorted.
         If SelectedSlide.Type = "BLANK" Then IndexMin += 1
-        SortSlides(CInt(IndexMin))
+        SortSlides(IndexMin)
 
     End Sub
 
