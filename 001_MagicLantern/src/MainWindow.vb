@@ -457,10 +457,10 @@ Public Class MainWindow
         ' just added.
         AddSlide.Index = pnlSlides.Controls.Count + 1
         pnlSlides.Controls.Add(AddSlide)
-        pnlSlides.Controls(AddSlide.Index - 1).Top = 8
-        ' 8 equals Gutter. Adding the non-positive AutoScrollPosition.X places the slide correctly
-        ' when the panel is scrolled.
-        pnlSlides.Controls(AddSlide.Index - 1).Left = ((AddSlide.Index - 1) * SlideSpace) + 8 + pnlSlides.AutoScrollPosition.X
+        pnlSlides.Controls(AddSlide.Index - 1).Top = Gutter
+        ' Adding the non-positive AutoScrollPosition.X places the slide correctly when the panel is
+        ' scrolled.
+        pnlSlides.Controls(AddSlide.Index - 1).Left = ((AddSlide.Index - 1) * SlideSpace) + Gutter + pnlSlides.AutoScrollPosition.X
         ScrollPanel(AddSlide.Index)
         pnlSlides.Invalidate()
         Application.DoEvents()
@@ -1301,7 +1301,7 @@ Public Class MainWindow
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
-        AboutBox.Label4.Text = "Version 1.30"
+        AboutBox.Label4.Text = Version
         AboutBox.Show()
     End Sub
 
