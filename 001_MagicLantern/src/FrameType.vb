@@ -348,7 +348,7 @@ Public Class FrameType
                     PauseOnceFlag = False
                 End If
                 If Not Paused Then
-                    ' FindNextSlide returning True ends the show, yet this slide still fades out.
+                    ' A next slide found starts in the other frame while this one fades out.
                     If Not testing AndAlso MainWindow.FindNextSlide Then
                         RaiseEvent Finished()
                     End If

@@ -321,8 +321,7 @@ Public Class SlideType
             Interval2 = Interval2 + 4000 * ZFactorTemp * 100 / My.Settings.ZoomSpeed
             Interval2 = Interval2 + 10 * Distance * 100 / My.Settings.PanSpeed
         End If
-        ' Each pass replaces the first "&" with "and". Labels would otherwise take "&" as a
-        ' mnemonic prefix and hide it.
+        ' Rounded down to a whole half second.
         Interval2 = 500 * (Interval2 \ 500)
     End Sub
 
