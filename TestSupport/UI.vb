@@ -10,6 +10,7 @@ Public Module UI
     Private UIThread As Threading.Thread
     Private ReadOnly Steps As New Queue(Of KeyValuePair(Of String, Action(Of Form)))
     Private Ticker As Timer
+    Private ReadOnly DialogFolder As String = NewFolder()
     ''' <summary>The message (or title) of each modal box that Answer clicked, oldest first.</summary>
     Public ReadOnly Seen As New List(Of String)
 
@@ -46,6 +47,9 @@ Public Module UI
     ''' </summary>
     Public Sub Answer(ByVal Button As String, Optional ByVal Fill As Action(Of Form) = Nothing)
         Steps.Enqueue(New KeyValuePair(Of String, Action(Of Form))(Button, Fill))
+        ' Mono's file dialog opens in the folder it showed last (kept in ~/.mono/mwf_config) and makes thumbnails of the
+        ' pictures there on a thread that deadlocks with a click before it ends: an answered box opens in an empty folder.
+        GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig").GetMethod("SetValue").Invoke(Nothing, {"FileDialog", "LastFolder", DialogFolder})
         If Ticker IsNot Nothing Then Return
         Ticker = New Timer With {.Interval = 50}
         AddHandler Ticker.Tick, Sub()
